@@ -478,7 +478,8 @@ Public Class MainForm
     End Sub
 
     Private Sub tsmiQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiQuit.Click
-        System.Windows.Forms.Application.Exit()
+        ' Closing the main form ends the program and raises FormClosed, which saves the layout.
+        Me.Close()
     End Sub
 
     Private Sub tsmiFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiFind.Click, tsmiListSearch.Click
