@@ -308,6 +308,9 @@ Public Class SettingConnectForm
 
                 Case 1
                     row = .NewRow
+                    ' Named before it is added: adding the first row selects it in the list, and
+                    ' the list then copies the row's name into txtSettingName.
+                    row("Name") = Me.txtSettingName.Text
                     .Rows.Add(row)
 
                 Case 2
