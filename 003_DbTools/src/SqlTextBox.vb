@@ -116,6 +116,22 @@ Public NotInheritable Class SqlTextBox
         UndoText()
     End Sub
 
+    ''' <summary>
+    ''' Selects the match, as the control does on Windows; Mono's RichTextBox.Find only returns it.
+    ''' </summary>
+    Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal options As RichTextBoxFinds) As Integer
+        Return SelectFound(MyBase.Find(str, start, options), str)
+    End Function
+
+    Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal [end] As Integer, ByVal options As RichTextBoxFinds) As Integer
+        Return SelectFound(MyBase.Find(str, start, [end], options), str)
+    End Function
+
+    Private Function SelectFound(ByVal idx As Integer, ByVal str As String) As Integer
+        If idx >= 0 Then Me.Select(idx, str.Length)
+        Return idx
+    End Function
+
 #Region " ColorWords "
 
     Private Shared _checkWords1 As List(Of Regex)
