@@ -1,0 +1,5 @@
+#!/usr/bin/env bash
+# Builds and starts the program under Mono (under Xvfb when there is no display), with the
+# stand-ins it needs. Config.xml is read from and written to the current folder.
+source "$(dirname "$0")/setup.sh"
+mono "$ROOT/001_DbAdmin/src/bin/Debug/DbAdmin.exe" "$@"

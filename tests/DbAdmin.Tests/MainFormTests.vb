@@ -1,0 +1,191 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+
+''' <summary>
+''' The program's jobs that need no database, through MainForm and the dialogs it opens. Each test
+''' works in a folder of its own, where Config.xml is written.
+''' </summary>
+Public Class MainFormTests
+    Implements IDisposable
+
+    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+    Private ReadOnly _oldDir As String = Environment.CurrentDirectory
+
+    Public Sub New()
+        Directory.CreateDirectory(_dir)
+        Environment.CurrentDirectory = _dir
+        Variable.SqlTextFont = Nothing
+        ' Each test is a new start of the program, which reads the settings from its Config.xml.
+        GetType(SettingConnectForm).GetField("_isInit", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Close()
+        Next
+        Environment.CurrentDirectory = _oldDir
+        Directory.Delete(_dir, True)
+    End Sub
+
+    Private Shared Function ShowMain() As MainForm
+        Dim f As New MainForm
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
+    Private Shared Sub Leave(ByVal c As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Key(ByVal c As Control, ByVal keyData As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(keyData)})
+    End Sub
+
+    <Fact>
+    Public Sub QuitSavesTheLayoutAndTheNextStartRestoresIt()
+        Dim f As MainForm = ShowMain()
+        Assert.True(f.pnlLists.Visible)
+        f.Size = New Size(900, 650)
+        f.tsmiViewObjects.PerformClick()
+        f.tsmiQuit.PerformClick()
+        Application.DoEvents()
+        Assert.True(IO.File.Exists("Config.xml"))
+
+        Dim g As MainForm = ShowMain()
+        Assert.Equal(New Size(900, 650), g.Size)
+        Assert.True(g.tsmiViewObjects.Checked)
+        Assert.True(g.pnlObjects.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ViewMenuShowsAndHidesThePanes()
+        Dim f As MainForm = ShowMain()
+        Assert.True(f.slgList1.Visible)
+        Assert.False(f.slgList2.Visible)
+        f.tsmiViewViews.PerformClick()
+        Assert.True(f.slgList2.Visible)
+        Assert.Equal(DockStyle.Fill, f.slgList2.Dock)
+        f.tsmiViewStoreds.PerformClick()
+        Assert.False(f.slgList1.Visible)
+        f.tsmiViewViews.PerformClick()
+        ' With both lists and the object tree hidden, the whole list pane goes.
+        Assert.False(f.pnlStoredView.Visible)
+        Assert.False(f.pnlLists.Visible)
+        f.tsmiViewObjects.PerformClick()
+        Assert.True(f.pnlLists.Visible)
+        Assert.Equal(DockStyle.Fill, f.pnlObjects.Dock)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectionSettingsAreSavedRenamedAndDeleted()
+        Dim f As MainForm = ShowMain()
+        Dim saved As String = Nothing, stored As String = Nothing
+        Dim afterDuplicate, afterRename, afterDelete As String()
+        Dim names As Func(Of String()) = Function() SettingConnectForm.SettingList.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray()
+        Dim m As Modal = Modal.Answer(
+            Sub(dlg)
+                Dim d As SettingConnectForm = DirectCast(dlg, SettingConnectForm)
+                d.txtSettingName.Text = ""
+                d.btnSave.PerformClick()
+                d.txtSettingName.Text = "test1"
+                d.txtConnectString.Text = "Data Source=127.0.0.1;Initial Catalog=dbadmin_test;User ID=dbadmin;Password=secret"
+                Leave(d.txtConnectString)
+                d.btnSave.PerformClick()
+                saved = names()(0)
+                stored = SettingConnectForm.GetConnect(CStr(SettingConnectForm.SettingList.Rows(0)("Data")))
+                d.btnNew.PerformClick()
+                d.txtSettingName.Text = "test2"
+                d.btnSave.PerformClick()
+                d.lstList.SelectedIndex = 1
+                d.btnNameChange.PerformClick()
+                d.txtSettingName.Text = "test1"
+                d.btnSave.PerformClick()
+                afterDuplicate = names()
+                d.txtSettingName.Text = "test3"
+                d.btnSave.PerformClick()
+                afterRename = names()
+                d.btnDelete.PerformClick()
+                afterDelete = names()
+                d.btnClose.PerformClick()
+            End Sub,
+            Modal.Press(DialogResult.OK), Modal.Press(DialogResult.OK), Modal.Press(DialogResult.OK))
+        f.tsmiSettingConnect.PerformClick()
+
+        Assert.True(m.Done)
+        Assert.Equal("test1", saved)
+        Dim b As New SqlClient.SqlConnectionStringBuilder(stored)
+        Assert.Equal({"127.0.0.1", "dbadmin_test", "dbadmin", "secret"}, {b.DataSource, b.InitialCatalog, b.UserID, b.Password})
+        Assert.Equal({"test1", "test2"}, afterDuplicate)
+        Assert.Equal({"test1", "test3"}, afterRename)
+        Assert.Equal({"test1"}, afterDelete)
+        Assert.Equal({"設定名は必須です。", "設定名が重複しています。" & vbCrLf & "変更してください。", "設定'test3'を一覧から削除します。"}, m.Messages.ToArray())
+        Using ini As New DbOpt.IniXml
+            Assert.Equal(1, DirectCast(ini.ReadObject("Connect", "Settings", GetType(DataTable)), DataTable).Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorsAreNumberedSearchedSavedAndUndone()
+        Dim f As MainForm = ShowMain()
+        f.tsmiFileNew.PerformClick()
+        f.tsmiFileOpen.PerformClick()
+        Assert.Equal({"新規1.sql", "新規2.sql"}, f.MdiChildren.Select(Function(c) c.Text).ToArray())
+
+        Dim ed As SqlTextForm = DirectCast(f.MdiChildren(0), SqlTextForm)
+        ed.SqlText = "select a" & vbLf & "select b"
+        ed.rtbSQL.Select(0, 0)
+        ed.FindNext("select")
+        Assert.Equal(0, ed.rtbSQL.SelectionStart)
+        Key(ed.rtbSQL, Keys.F3)
+        Assert.Equal(9, ed.rtbSQL.SelectionStart)
+        Key(ed.rtbSQL, Keys.F3 Or Keys.Shift)
+        Assert.Equal(0, ed.rtbSQL.SelectionStart)
+        Dim m As Modal = Modal.Answer(Modal.Press(DialogResult.OK))
+        ed.FindNext("zzz")
+        Assert.Equal({"見つかりませんでした。"}, m.Messages.ToArray())
+
+        Dim fname As String = Path.Combine(_dir, "a.sql")
+        Variable.SavePath = Path.GetTempPath()
+        m = Modal.Answer(Modal.ChooseFile(fname))
+        ed.tsmiFileSaveAsName.PerformClick()
+        Dim sjis As Encoding = Encoding.GetEncoding("shift_jis")
+        Assert.Equal("a.sql", ed.Text)
+        Assert.Equal(_dir, Variable.SavePath)
+        Assert.Equal(ed.SqlText, IO.File.ReadAllText(fname, sjis))
+        ed.SqlText = "select '表示'"
+        ed.tsmiFileOverwrite.PerformClick()
+        Assert.Equal(sjis.GetBytes("select '表示'"), IO.File.ReadAllBytes(fname))
+
+        ed.ActiveControl = ed.rtbSQL
+        ed.SqlText = "select 2"
+        ed.tsmiUndo.PerformClick()
+        Assert.Equal("select '表示'", ed.SqlText)
+        ed.tsmiUndo.PerformClick()
+        Assert.Equal("select '表示'", ed.SqlText)
+
+        f.CloseAllToolStripMenuItem.PerformClick()
+        Assert.Empty(f.MdiChildren)
+    End Sub
+
+    <Fact>
+    Public Sub FontChangeReachesEveryOpenEditorAndIsSaved()
+        Dim f As MainForm = ShowMain()
+        f.tsmiFileNew.PerformClick()
+        f.tsmiFileNew.PerformClick()
+        Variable.SqlTextFont = New Font(FontFamily.GenericMonospace, 14)
+        Dim m As Modal = Modal.Answer(Sub(dlg) Modal.Find(Of Button)(dlg, Function(b) b.Text = "OK").PerformClick())
+        f.tsmiFontChange.PerformClick()
+        Assert.True(m.Done)
+        For Each ed As SqlTextForm In f.MdiChildren
+            Assert.Equal(14, ed.rtbSQL.Font.Size)
+        Next
+        f.Close()
+        Using ini As New DbOpt.IniXml
+            Assert.Equal(14, ini.ReadFont("Variable", "SqlTextFont").Size)
+        End Using
+    End Sub
+
+End Class
