@@ -1,6 +1,9 @@
 #!/usr/bin/env bash
 # Installs what is missing, builds, and runs every test under Mono; exits non-zero when one fails.
+# The tests reach the SQL Server stand-in on a port of their own, as DBADMIN_TEST_SERVER.
+STANDIN_PORT=14333
 source "$(dirname "$0")/setup.sh"
+export DBADMIN_TEST_SERVER="127.0.0.1,$STANDIN_PORT"
 rm -rf "$BUILD/xunit" && mkdir -p "$BUILD/xunit"
 NUGET=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 cp "$NUGET"/xunit.runner.console/2.9.3/tools/net48/* "$BUILD/xunit/"
