@@ -28,7 +28,7 @@ Public Class MainFormTests
         Directory.Delete(_dir, True)
     End Sub
 
-    Private Shared Function ShowMain() As MainForm
+    Friend Shared Function ShowMain() As MainForm
         Dim f As New MainForm
         f.Show()
         Application.DoEvents()
@@ -36,11 +36,11 @@ Public Class MainFormTests
     End Function
 
     ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
-    Private Shared Sub Leave(ByVal c As Control)
+    Friend Shared Sub Leave(ByVal c As Control)
         GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub Key(ByVal c As Control, ByVal keyData As Keys)
+    Friend Shared Sub Key(ByVal c As Control, ByVal keyData As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(keyData)})
     End Sub
 
