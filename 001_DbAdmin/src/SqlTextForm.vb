@@ -165,6 +165,8 @@ Public Class SqlTextForm
             End If
 
         Catch ex As Exception
+            ' A failed run unsubscribes too, or every later run would show its messages twice.
+            RemoveHandler DbTools.DataAccess.ConnectionInfoMessage, AddressOf OnInfoMessage
             ' Errors go to the message tab instead of propagating, after any info messages already
             ' received.
             rtbMessage.Text &= ex.Message

@@ -202,11 +202,16 @@ Public Class DatabaseTests
 
         ed.SqlText = "DO $$ BEGIN RAISE NOTICE 'hello'; END $$"
         ed.tsmiExecute.PerformClick()
-        Assert.Contains("hello", ed.rtbMessage.Text)
+        Dim notice As String = ed.rtbMessage.Text
+        Assert.Contains("hello", notice)
         Assert.True(ed.pnlBottom.Visible)
         ed.SqlText = "select * from nosuch"
         ed.tsmiExecute.PerformClick()
         Assert.Contains("relation ""nosuch"" does not exist", ed.rtbMessage.Text)
+        ' A failed run leaves no second subscription behind: the notice comes back as before.
+        ed.SqlText = "DO $$ BEGIN RAISE NOTICE 'hello'; END $$"
+        ed.tsmiExecute.PerformClick()
+        Assert.Equal(notice, ed.rtbMessage.Text)
         ed.SqlText = "update tags set tag = tag"
         ed.tsmiExecute.PerformClick()
         Assert.Equal("実行しました。", ed.rtbMessage.Text)
