@@ -10,7 +10,7 @@ Public Class SystemListGrid
     ''' </summary>
     Public Event ListDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
 
-    Friend WithEvents lblTitle As New Label
+    Friend lblTitle As New Label
     Friend WithEvents dgvList As New DataGridView
     Friend clmnObjectId As New DataGridViewTextBoxColumn
     Friend clmnName As New DataGridViewTextBoxColumn
