@@ -117,6 +117,13 @@ Public NotInheritable Class SqlTextBox
     End Sub
 
     ''' <summary>
+    ''' Routes the public Paste to the plain-text paste, as WM_PASTE does; Mono's Paste sends no WM_PASTE.
+    ''' </summary>
+    Public Shadows Sub Paste()
+        PasteText()
+    End Sub
+
+    ''' <summary>
     ''' Selects the match, as the control does on Windows; Mono's RichTextBox.Find only returns it.
     ''' </summary>
     Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal options As RichTextBoxFinds) As Integer
@@ -744,11 +751,11 @@ Public NotInheritable Class SqlTextBox
         Dim itx As IDataObject = Clipboard.GetDataObject()
         Dim ttx As String
 
-        If (itx.GetDataPresent(DataFormats.Text)) Then
+        If (itx.GetDataPresent(DataFormats.UnicodeText)) Then
             Try
                 Dim hnd As New HandleRef(Me, Me.Handle)
                 LockWindowUpdate(hnd.Handle)
-                ttx = CType(itx.GetData(DataFormats.Text), String)
+                ttx = CType(itx.GetData(DataFormats.UnicodeText), String)
                 Me.SelectedText = ttx
             Finally
                 LockWindowUpdate(Nothing)
