@@ -194,7 +194,12 @@ Public Class DatabaseTests
         Dim ed As SqlTextForm = DirectCast(f.MdiChildren(0), SqlTextForm)
         ed.SqlText = "select 1 as a" & vbLf & "select 2 as b, 3 as c"
         ed.tsmiExecute.PerformClick()
-        Assert.Equal(2, ed.pnlGrid.Controls.OfType(Of DataGridView).Count())
+        Dim grids As DataGridView() = ed.pnlGrid.Controls.OfType(Of DataGridView).ToArray()
+        Assert.Equal(2, grids.Length)
+        ed.ActiveControl = grids(0)
+        grids(0).SelectAll()
+        ed.tsmiCopy.PerformClick()
+        Assert.Contains("1", Clipboard.GetText())
         Assert.Equal({ed.tpResult}, ed.tcMain.TabPages.Cast(Of TabPage).ToArray())
         Assert.True(ed.pnlBottom.Visible)
         ed.tsmiResultHide.PerformClick()

@@ -165,6 +165,12 @@ Public Class MainFormTests
         Assert.Equal("select '表示'", ed.SqlText)
         ed.tsmiUndo.PerformClick()
         Assert.Equal("select '表示'", ed.SqlText)
+        ed.tsmiSelectAll.PerformClick()
+        ed.tsmiCut.PerformClick()
+        Assert.Equal("", ed.SqlText)
+        Assert.Equal("select '表示'", Clipboard.GetText())
+        ed.tsmiPaste.PerformClick()
+        Assert.Equal("select '表示'", ed.SqlText)
 
         f.CloseAllToolStripMenuItem.PerformClick()
         Assert.Empty(f.MdiChildren)
