@@ -8,7 +8,7 @@ Imports System.Threading
 ''' stand-in (DBADMIN_TEST_SERVER) and the database dbadmin_test, which each test fills anew.
 ''' </summary>
 Public Class DatabaseTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private Shared ReadOnly Server As String = If(Environment.GetEnvironmentVariable("DBADMIN_TEST_SERVER"), "127.0.0.1,14333")
     Private Shared ReadOnly ConnectString As String = "Data Source=" & Server & ";Initial Catalog=dbadmin_test;User ID=dbadmin;Password=dbadmin"
@@ -29,16 +29,7 @@ Public Class DatabaseTests
         "create function items_touch() returns trigger language plpgsql as $$ begin raise notice 'touched'; return new; end $$" & vbLf &
         "create trigger items_trg before insert on items for each row execute function items_touch()"
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-    Private ReadOnly _oldDir As String = Environment.CurrentDirectory
-
     Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Environment.CurrentDirectory = _dir
-        ' Each test is a new start of the program: the settings are read again, and only this test's
-        ' MainForm follows the connection's state.
-        GetType(SettingConnectForm).GetField("_isInit", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
-        GetType(DbTools.DataAccess).GetField("ConnectionStateChangeEvent", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         ' As in the program, posted work (the tree's background loading) runs on the UI thread.
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         DbTools.DataAccess.ConnectionString = ConnectString
@@ -47,13 +38,9 @@ Public Class DatabaseTests
         SaveSetting(ConnectString)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            f.Close()
-        Next
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         DbTools.DataAccess.ActiveConnection.Close()
-        Environment.CurrentDirectory = _oldDir
-        Directory.Delete(_dir, True)
     End Sub
 
     ''' <summary>A saved connection setting in Config.xml, which the next start lists first.</summary>
@@ -78,7 +65,7 @@ Public Class DatabaseTests
 
     ''' <summary>Starts the program and connects with the saved setting through the 接続 toggle.</summary>
     Private Shared Function Connect() As MainForm
-        Dim f As MainForm = MainFormTests.ShowMain()
+        Dim f As MainForm = ShowMain()
         f.tsmiViewObjects.PerformClick()
         f.tsmiViewViews.PerformClick()
         f.tsbConnect.PerformClick()
@@ -136,7 +123,7 @@ Public Class DatabaseTests
     Public Sub AWrongPasswordShowsWhyAndLeavesTheToggleOff()
         SaveSetting(ConnectString.Replace("Password=dbadmin", "Password=wrong"))
         Dim m As Modal = Modal.Answer(Modal.Press(DialogResult.OK))
-        Dim f As MainForm = MainFormTests.ShowMain()
+        Dim f As MainForm = ShowMain()
         f.tsbConnect.PerformClick()
         Assert.True(m.Done)
         Assert.StartsWith("接続できませんでした", m.Messages(0))

@@ -1,48 +1,11 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Text
 
 ''' <summary>
-''' The program's jobs that need no database, through MainForm and the dialogs it opens. Each test
-''' works in a folder of its own, where Config.xml is written.
+''' The program's jobs that need no database, through MainForm and the dialogs it opens.
 ''' </summary>
 Public Class MainFormTests
-    Implements IDisposable
-
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-    Private ReadOnly _oldDir As String = Environment.CurrentDirectory
-
-    Public Sub New()
-        Directory.CreateDirectory(_dir)
-        Environment.CurrentDirectory = _dir
-        Variable.SqlTextFont = Nothing
-        ' Each test is a new start of the program, which reads the settings from its Config.xml.
-        GetType(SettingConnectForm).GetField("_isInit", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, False)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            f.Close()
-        Next
-        Environment.CurrentDirectory = _oldDir
-        Directory.Delete(_dir, True)
-    End Sub
-
-    Friend Shared Function ShowMain() As MainForm
-        Dim f As New MainForm
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
-
-    ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
-    Friend Shared Sub Leave(ByVal c As Control)
-        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
-    Friend Shared Sub Key(ByVal c As Control, ByVal keyData As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(keyData)})
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub QuitSavesTheLayoutAndTheNextStartRestoresIt()
