@@ -289,15 +289,17 @@ sealed class TdsSession
         w.Done(DoneMore | DoneCount, rows.Count);
     }
 
+    /// <summary>Types sent as SQL Server's own; every other type goes as nvarchar(max) text.</summary>
+    static readonly HashSet<Type> Fixed = new HashSet<Type>
+        { typeof(short), typeof(int), typeof(long), typeof(bool), typeof(float), typeof(double), typeof(decimal), typeof(DateTime) };
+
     static byte SizeOf(Type t) => t == typeof(short) ? (byte)2 : t == typeof(int) ? (byte)4 : (byte)8;
 
     static void WriteValue(TokenWriter w, Type t, byte scale, object v)
     {
-        bool plp = !(t == typeof(short) || t == typeof(int) || t == typeof(long) || t == typeof(bool)
-                     || t == typeof(float) || t == typeof(double) || t == typeof(decimal) || t == typeof(DateTime));
         if (v == null)
         {
-            if (plp) w.ULong(ulong.MaxValue); else w.Byte(0);
+            if (Fixed.Contains(t)) w.Byte(0); else w.ULong(ulong.MaxValue);
             return;
         }
         if (t == typeof(short)) { w.Byte(2); w.Bytes(BitConverter.GetBytes((short)v)); }
