@@ -18,6 +18,10 @@ Public Class SystemInfoTreeView
         ' A refresh requested while loading is ignored, not queued. RunWorkerAsync would throw
         ' while busy.
         If bwSetTreeView.IsBusy Then Return
+        ' Mono's Invoke on a control with no window handle yet runs on the calling worker and
+        ' makes the handle there, so every later worker's Invoke waits on that ended thread. The
+        ' hidden bar's handle is made here, on the UI thread, where Windows' Invoke would run.
+        Dim barHandle As IntPtr = pbProgress.Handle
         bwSetTreeView.RunWorkerAsync()
     End Sub
 

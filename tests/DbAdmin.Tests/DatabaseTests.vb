@@ -117,6 +117,11 @@ Public Class DatabaseTests
         Assert.Null(f.slgList2.DataSource)
         Assert.Equal(3, f.silObjects.tvTables.Nodes.Count)
         Assert.Empty(f.silObjects.tvTables.Nodes(0).Nodes)
+
+        f.tsbConnect.PerformClick()
+        Pump(Function() Not f.silObjects.bwSetTreeView.IsBusy)
+        Assert.Equal({"items", "tags"}, Texts(roots(0).Nodes))
+        Assert.Equal({"add_item", "item_count", "items_touch", "items_trg"}, Texts(roots(2).Nodes))
     End Sub
 
     <Fact>
