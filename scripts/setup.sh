@@ -10,6 +10,7 @@ mkdir -p "$BUILD/stubs"
 missing=()
 command -v mono >/dev/null && command -v mcs >/dev/null || missing+=(mono-devel)
 command -v Xvfb >/dev/null || missing+=(xvfb)
+command -v xdotool >/dev/null || missing+=(xdotool)
 command -v gcc >/dev/null || missing+=(gcc)
 command -v pg_ctlcluster >/dev/null && ls /usr/lib/postgresql/*/bin/postgres >/dev/null 2>&1 || missing+=(postgresql)
 if [ ${#missing[@]} -gt 0 ]; then

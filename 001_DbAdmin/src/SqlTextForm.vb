@@ -444,6 +444,21 @@ Public Class SqlTextForm
     End Sub
 
     ''' <summary>
+    ''' This editor's shortcuts act on this editor. Mono gives a shortcut to the first opened
+    ''' editor's menu item, active or not; on Windows the active editor's merged items take it.
+    ''' 実行 (Ctrl+E) has a sub-menu, so its shortcut is left as it is.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        For Each item As ToolStripMenuItem In New ToolStripMenuItem() {tsmiFileOverwrite, tsmiUndo, tsmiRedo, tsmiCut, tsmiCopy, tsmiPaste, tsmiSelectAll, tsmiResultHide}
+            If item.ShortcutKeys = keyData Then
+                item.PerformClick()
+                Return True
+            End If
+        Next
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
     ''' 実行
     ''' </summary>
     ''' <param name="sender"></param>

@@ -140,6 +140,33 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub AShortcutActsOnTheActiveEditorNotTheFirstOpened()
+        Dim f As MainForm = ShowMain()
+        f.tsmiFileNew.PerformClick()
+        f.tsmiFileNew.PerformClick()
+        Dim first As SqlTextForm = DirectCast(f.MdiChildren(0), SqlTextForm)
+        Dim second As SqlTextForm = DirectCast(f.MdiChildren(1), SqlTextForm)
+        Assert.Same(second, f.ActiveMdiChild)
+        second.rtbSQL.Focus()
+        Application.DoEvents()
+        ' Ctrl+R as the X server delivers it, with the pointer over the second editor, handled by a
+        ' message loop like the program's (DoEvents hands no key to a shortcut).
+        Dim p As Point = second.rtbSQL.PointToScreen(New Point(20, 20))
+        Dim context As New ApplicationContext
+        Dim limit As Date = Now.AddSeconds(5)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               If first.pnlBottom.Visible OrElse second.pnlBottom.Visible OrElse Now > limit Then context.ExitThread()
+                           End Sub
+        t.Start()
+        Diagnostics.Process.Start("xdotool", String.Format("mousemove {0} {1} key ctrl+r", p.X, p.Y))
+        Application.Run(context)
+        t.Stop()
+        Assert.False(first.pnlBottom.Visible)
+        Assert.True(second.pnlBottom.Visible)
+    End Sub
+
+    <Fact>
     Public Sub FontChangeReachesEveryOpenEditorAndIsSaved()
         Dim f As MainForm = ShowMain()
         f.tsmiFileNew.PerformClick()
