@@ -206,16 +206,17 @@ Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing unless both lists are loaded, and callers treat that as no data. The merge
-    ''' goes into a new table, so both grid sources stay untouched.
+    ''' Returns Nothing unless both lists are loaded, and callers treat that as no data. The rows
+    ''' each list shows, through its filter, are merged into a new table, so both grid sources stay
+    ''' untouched.
     ''' </summary>
     Private Function GetMergeDataTable(ByVal dt1 As System.Data.DataTable, ByVal dt2 As System.Data.DataTable) As System.Data.DataTable
         Dim dt As System.Data.DataTable = Nothing
         If dt1 Is Nothing Then Return dt
         If dt2 Is Nothing Then Return dt
         dt = New DataTable
-        dt.Merge(dt1)
-        dt.Merge(dt2)
+        dt.Merge(dt1.DefaultView.ToTable())
+        dt.Merge(dt2.DefaultView.ToTable())
         Return dt
     End Function
 

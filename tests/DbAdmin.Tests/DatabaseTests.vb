@@ -309,6 +309,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub SaveListWritesEachListedDefinitionIntoTheFolder()
         Dim f As MainForm = Connect()
+        CType(f.slgList1.DataSource, DataTable).DefaultView.RowFilter = "type = 'P'"
         Dim folder As String = Path.Combine(_dir, "list")
         f.fbdSelectFolder.SelectedPath = _dir
         Dim m As Modal = Modal.Answer(
@@ -319,7 +320,7 @@ Public Class DatabaseTests
         f.tsmiFileSaveAsList.PerformClick()
         Assert.True(m.Done)
         Dim files As String() = Directory.GetFiles(folder).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray()
-        Assert.Equal({"add_item.sql", "item_count.sql", "item_names.sql", "items_touch.sql", "items_trg.sql"}, files)
+        Assert.Equal({"add_item.sql", "item_names.sql"}, files)
         Dim id As Integer = CInt(CType(f.slgList2.DataSource, DataTable).Rows(0)("object_id"))
         Assert.Equal(DbTools.SystemData.GetRegistString(id), IO.File.ReadAllText(Path.Combine(folder, "item_names.sql"), Encoding.GetEncoding("shift_jis")))
     End Sub
