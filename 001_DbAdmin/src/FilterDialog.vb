@@ -194,6 +194,11 @@ Public Class FilterDialog
         Me.txtDateModify.Text = String.Format("{0:yyyy/MM/dd}", Convert.ToDateTime(dateString))
     End Sub
 
+    Private Sub btnDateToday_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDateToday.Click
+        Me.dtpDateCreateBase.Value = DateTime.Today
+        Me.dtpDateModifyBase.Value = DateTime.Today
+    End Sub
+
     Private Sub tsmiNameDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiNameDelete.Click
         Me.lstNames.Items.Remove(Me.lstNames.SelectedItem)
     End Sub
@@ -257,13 +262,15 @@ Public Class FilterDialog
                             Dim sdt As DateTime = tgtDt
                             ' The bounds are swapped so the lower date comes first whatever the
                             ' sign: days 5 gives base to base+5, days -5 gives base-5 to base.
+                            ' The upper bound is the next day's midnight, so the last day counts
+                            ' whole.
                             If sdt < fdt Then
                                 sdt = fdt : fdt = tgtDt
                             End If
                             tmod = dirCol & " >= '" & _
                                         String.Format("{0:yyyy/MM/dd}", fdt) & "' and " & _
-                                   dirCol & " <='" & _
-                                        String.Format("{0:yyyy/MM/dd}", sdt) & "'"
+                                   dirCol & " <'" & _
+                                        String.Format("{0:yyyy/MM/dd}", sdt.AddDays(1)) & "'"
                         Case Else
                     End Select
                 End If

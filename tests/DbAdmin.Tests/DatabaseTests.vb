@@ -302,6 +302,30 @@ Public Class DatabaseTests
             Assert.Equal(If(days = 1, 0, 4), Names(f.slgList1).Length)
         Next
 
+        ' 本日指定 puts both base dates back to today, and a day range ending today holds today's
+        ' changes.
+        Dim bases As Date() = Nothing
+        m = Modal.Answer(
+            Sub(d)
+                Dim dlg As FilterDialog = DirectCast(d, FilterDialog)
+                dlg.tabcSettings.SelectedTab = dlg.tabpDate
+                dlg.chkDateCreateMode0.Checked = False
+                dlg.dtpDateCreateBase.Value = Date.Today.AddDays(-30)
+                dlg.dtpDateModifyBase.Value = Date.Today.AddDays(-30)
+                dlg.btnDateToday.PerformClick()
+                bases = {dlg.dtpDateCreateBase.Value.Date, dlg.dtpDateModifyBase.Value.Date}
+                dlg.nudDateModifyValue.Value = -7
+                dlg.chkDateModifyMode1.Checked = True
+                dlg.btnTmpSet.PerformClick()
+                preview = dlg.dgvList.Rows.Count
+                dlg.OK_Button.PerformClick()
+            End Sub)
+        f.tsmiFilterSet.PerformClick()
+        Assert.True(m.Done)
+        Assert.Equal({Date.Today, Date.Today}, bases)
+        Assert.Equal(4, preview)
+        Assert.Equal(4, Names(f.slgList1).Length)
+
         f.tsmiFilterClear.PerformClick()
         Assert.Equal(4, Names(f.slgList1).Length)
     End Sub
