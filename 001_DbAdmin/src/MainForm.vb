@@ -14,8 +14,12 @@ Public Class MainForm
             End If
             ini.WriteObject("pnlLists", "Width", Me.pnlLists.Width)
             ' The section and key names here must stay identical to the ones LoadView reads, or
-            ' the value is silently lost.
+            ' the value is silently lost. Docked Fill (both lists hidden), the object pane is
+            ' stretched; docked Left for the moment, it has the width it takes when a list returns.
+            Dim objectsDock As DockStyle = Me.pnlObjects.Dock
+            Me.pnlObjects.Dock = DockStyle.Left
             ini.WriteObject("pnlTable", "Width", Me.pnlObjects.Width)
+            Me.pnlObjects.Dock = objectsDock
             ini.WriteObject("slgList1", "Height", Me.slgList1.Height)
             ini.WriteObject("slgList2", "Height", Me.slgList2.Height)
             ini.WriteObject("tsmiViewObjects", "Checked", Me.tsmiViewObjects.Checked)

@@ -24,6 +24,23 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ALayoutSavedWithBothListsHiddenLeavesThemRoomAtTheNextStart()
+        Dim f As MainForm = ShowMain()
+        f.tsmiViewObjects.PerformClick()
+        f.pnlObjects.Width = 150
+        f.tsmiViewStoreds.PerformClick()
+        Assert.Equal(DockStyle.Fill, f.pnlObjects.Dock)
+        f.tsmiQuit.PerformClick()
+
+        Dim g As MainForm = ShowMain()
+        g.tsmiViewStoreds.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(DockStyle.Left, g.pnlObjects.Dock)
+        Assert.Equal(150, g.pnlObjects.Width)
+        Assert.True(g.slgList1.Width > 0)
+    End Sub
+
+    <Fact>
     Public Sub ViewMenuShowsAndHidesThePanes()
         Dim f As MainForm = ShowMain()
         Assert.True(f.slgList1.Visible)
