@@ -7,6 +7,11 @@ export DBADMIN_TEST_SERVER="127.0.0.1,$STANDIN_PORT"
 rm -rf "$BUILD/xunit" && mkdir -p "$BUILD/xunit"
 NUGET=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 cp "$NUGET"/xunit.runner.console/2.9.3/tools/net48/* "$BUILD/xunit/"
+# Mono's file dialogs remember their last folder in ~/.mono and fall back to ~/Desktop once it is
+# gone (each test deletes its folder), and a save dialog refuses to save while that is missing too:
+# the tests run with a home of their own that has one.
+rm -rf "$BUILD/home" && mkdir -p "$BUILD/home/Desktop"
+export HOME="$BUILD/home"
 set +e
 mono "$BUILD/xunit/xunit.console.exe" \
   "$ROOT"/tests/DbOpt.Tests/bin/Debug/DbOpt.Tests.dll \
