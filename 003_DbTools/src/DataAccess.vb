@@ -63,7 +63,7 @@ Public Class DataAccess
 
         ss = System.Configuration.ConfigurationManager.ConnectionStrings.Item(CONNECT_NAME)
         If Not ss Is Nothing Then
-            _sqlConnectionSB = New SqlConnectionStringBuilder
+            _sqlConnectionSB = New SqlConnectionStringBuilder(ss.ConnectionString)
         Else
             _sqlConnectionSB = New SqlConnectionStringBuilder
         End If
@@ -444,10 +444,11 @@ Public Class DataAccess
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function ExecuteSql(ByVal sql As String) As Boolean
-        ' Errors raised by the command itself are not caught here and reach the caller.
+        ' Errors raised by the command itself are not caught here and reach the caller. False when
+        ' the connection cannot be opened, with the reason in LastException.
         Dim conn As SqlConnection = DataAccess.ActiveConnection
         Using da As New SqlDataAdapter
-            ExecuteSql = True
+            ExecuteSql = False
             da.SelectCommand = New SqlCommand
             With da.SelectCommand
                 .CommandText = sql
@@ -455,6 +456,7 @@ Public Class DataAccess
                 If DataAccess._Connect(conn) Then
                     .Connection = conn
                     .ExecuteNonQuery()
+                    ExecuteSql = True
                 End If
             End With
         End Using

@@ -24,6 +24,7 @@ Public Class File
          Dim header() As Byte = enc.GetBytes(text)
          fs.Write(header, 0, header.Length)
       End Using
+      ret = True
 
       Return ret
    End Function

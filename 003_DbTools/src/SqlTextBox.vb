@@ -593,7 +593,9 @@ Public NotInheritable Class SqlTextBox
             LockWindowUpdate(hnd.Handle)
 
             Const CFE_AUTOCOLOR As Integer = &H40000000
-            Dim clast As Integer = -1
+            ' With flg set, painting starts from idxS, so the text before the first match, or the
+            ' whole range when nothing matches, is reset too.
+            Dim clast As Integer = If(flg, idxS, -1)
             Dim normc As Integer = ColorTranslator.ToWin32(Me.ForeColor)
             Dim cf As CHARFORMAT = Me.GetCharFormat()
             cf.dwEffects = 0
@@ -626,8 +628,8 @@ Public NotInheritable Class SqlTextBox
                 clast = mi.Index + mi.Length
             Next mi
             ' Resets the tail after the last match up to idxE, whatever flg is. It runs only when
-            ' a match was painted.
-            If clast > 0 AndAlso clast < idxE Then
+            ' a match was painted, or with flg set.
+            If clast > -1 AndAlso clast < idxE Then
                 Me.SelectionStart = clast
                 Me.SelectionLength = idxE - clast
                 cf.crTextColor = normc

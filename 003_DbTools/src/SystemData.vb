@@ -17,11 +17,12 @@ Public Class SystemData
 
     ''' <summary>
     ''' Without Multiline, ^ only matches at the start of the text, so only the first whole word
-    ''' "create" is replaced. The lazy group keeps any leading comments or blank lines. Example: "--
+    ''' "create" is replaced. Only blank space and comments, which the first group keeps, may come
+    ''' before it, so a "create" inside a leading comment ("-- Create date: ...") stays. Example: "--
     ''' x" + newline + "CREATE VIEW v" becomes "-- x" + newline + "ALTER VIEW v". The word "created"
     ''' does not match.
     ''' </summary>
-    Private Shared ReadOnly _regAlter As New Regex("(^.*?)(\bcreate\b)", RegexOptions.Singleline Or RegexOptions.IgnoreCase Or RegexOptions.Compiled)
+    Private Shared ReadOnly _regAlter As New Regex("^((?>\s+|--[^\n]*|/\*.*?\*/)*)(\bcreate\b)", RegexOptions.Singleline Or RegexOptions.IgnoreCase Or RegexOptions.Compiled)
 
     ''' <summary>
     ''' インスタンス取得
@@ -156,10 +157,11 @@ Public Class SystemData
         ds = DataAccess.SelectSql(cmd)
         If Not ds Is Nothing AndAlso ds.Tables.Count > 0 Then
             dt = ds.Tables(0)
-            ' Returns an empty string when the id has no row in sys.sql_modules.
+            ' Returns an empty string when the id has no row in sys.sql_modules, or no definition
+            ' (an encrypted module).
             If dt.Rows.Count = 1 Then
                 dr = dt.Rows(0)
-                s = CStr(dr("definition"))
+                s = Convert.ToString(dr("definition"))
                 If alter Then
                     s = _regAlter.Replace(s, "$1ALTER")
                 End If

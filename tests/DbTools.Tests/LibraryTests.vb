@@ -27,6 +27,26 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub DataAccessStartsWithTheConnectionStringOfTheConfigFile()
+        Dim config As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".config")
+        IO.File.WriteAllText(config, "<configuration><connectionStrings><add name=""AppConnectionString"" connectionString=""Data Source=127.0.0.1;Initial Catalog=configured"" /></connectionStrings></configuration>")
+        ' A program of its own, started with that .config file.
+        Dim setup As New AppDomainSetup With {.ApplicationBase = Path.GetDirectoryName(GetType(LibraryTests).Assembly.Location), .ConfigurationFile = config}
+        Dim program As AppDomain = AppDomain.CreateDomain("program", Nothing, setup)
+        Try
+            program.DoCallBack(AddressOf ReadCatalog)
+            Assert.Equal("configured", program.GetData("catalog"))
+        Finally
+            AppDomain.Unload(program)
+            IO.File.Delete(config)
+        End Try
+    End Sub
+
+    Private Shared Sub ReadCatalog()
+        AppDomain.CurrentDomain.SetData("catalog", DbTools.DataAccess.InitialCatalog)
+    End Sub
+
+    <Fact>
     Public Sub SettingReadsBackWhatWasWrittenAndDefaultsOtherwise()
         Dim key As String = "k" & Guid.NewGuid().ToString("N")
         Assert.Equal("none", DbTools.Setting.Read("appSettings", key, "none"))
