@@ -240,7 +240,7 @@ namespace DbOpt
             xn = FindNode(sctn, idnt);
             if (xn != null)
             {
-                double.TryParse(xn.InnerText, out ret);
+                if (!double.TryParse(xn.InnerText, out ret)) ret = defVal;
             }
             return ret;
         }
@@ -280,7 +280,7 @@ namespace DbOpt
             xn = FindNode(sctn, idnt);
             if (xn != null)
             {
-                int.TryParse(xn.InnerText, out ret);
+                if (!int.TryParse(xn.InnerText, out ret)) ret = defVal;
             }
             return ret;
         }
@@ -384,6 +384,8 @@ namespace DbOpt
                 catch (Exception ex)
                 {
                     System.Diagnostics.Debug.WriteLine(ex.Message);
+                    // The old value stays.
+                    return;
                 }
 
                 stream.Seek(0, SeekOrigin.Begin);
