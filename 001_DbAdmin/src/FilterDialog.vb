@@ -32,11 +32,12 @@ Public Class FilterDialog
                                 ByVal e As System.EventArgs) Handles OK_Button.Click
         Try
             ' Only OK writes the built filter to the table's DefaultView; a rejected expression
-            ' shows its message here.
+            ' shows its message here and leaves the dialog open.
             _srcTable.DefaultView.RowFilter = TmpFileterStringGet()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", _
                 MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Exit Sub
         End Try
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -64,7 +65,7 @@ Public Class FilterDialog
         Dim dataPropName As String = Me.dgvList.Columns.Item(idx).DataPropertyName
         Dim res As String = ""
         If row IsNot Nothing Then
-            res = String.Format(frmt, dataPropName, row.Cells(propName).Value)
+            res = String.Format(frmt, dataPropName, Convert.ToString(row.Cells(propName).Value).Replace("'", "''"))
         End If
         Return res
     End Function
@@ -80,8 +81,9 @@ Public Class FilterDialog
         ' current row it is empty.
         Dim s As String = Me.GetAddString(Idx, "{0} = '{1}'")
 
-        ' Added clauses are joined with " or ", so each addition widens the match.
-        If Not String.IsNullOrEmpty(txtFilterString.Text) Then
+        ' Added clauses are joined with " or ", so each addition widens the match; with no current
+        ' row nothing is added.
+        If Not String.IsNullOrEmpty(txtFilterString.Text) AndAlso s <> "" Then
             txtFilterString.Text &= " or "
         End If
         txtFilterString.Text &= s
@@ -112,7 +114,7 @@ Public Class FilterDialog
                         Else
                             sep = True
                         End If
-                        rflt &= "'" & item.ToString() & "'"
+                        rflt &= "'" & item.ToString().Replace("'", "''") & "'"
                     Next item
                     rflt &= ")"
                 End If
@@ -180,7 +182,8 @@ Public Class FilterDialog
     Private Sub dgvList_RowEnter(ByVal sender As System.Object, _
                           ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvList.RowEnter
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
-        Dim row As DataGridViewRow = dgv.CurrentRow
+        ' The row being entered: CurrentRow is still the one left.
+        Dim row As DataGridViewRow = dgv.Rows(e.RowIndex)
         If row Is Nothing Then Exit Sub
 
         ' Cells are read by index: 1 name, 3 create date, 4 modify date.

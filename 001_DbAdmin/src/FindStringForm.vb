@@ -49,7 +49,13 @@ Public Class FindStringForm
             Return
         End If
 
-        FindDataSet()
+        Try
+            FindDataSet()
+        Catch ex As ArgumentException
+            ' Text that is not a regular expression leaves the dialog open, with the reason.
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -240,16 +240,17 @@ Public Class MainForm
         If dt IsNot Nothing Then
             Dim dc As Collections.IDictionary = FindStringForm.ShowFind(dt, title)
             ' Nothing from ShowFind means the dialog was cancelled, and an empty result means no
-            ' match. For keys A and B the filter becomes "name In ('A','B')".
+            ' match. For keys A and B the filter becomes "name In ('A','B')"; a quote in a name is
+            ' doubled, so O'B gives 'O''B'.
             If dc IsNot Nothing AndAlso dc.Count > 0 Then
                 Dim sort As String = "name In ("
                 Dim first As Boolean = True
                 For Each de As DictionaryEntry In dc
                     If first Then
-                        sort += "'" & de.Key & "'"
+                        sort += "'" & CStr(de.Key).Replace("'", "''") & "'"
                         first = False
                     Else
-                        sort += ",'" & de.Key & "'"
+                        sort += ",'" & CStr(de.Key).Replace("'", "''") & "'"
                     End If
                 Next
                 sort += ")"

@@ -237,16 +237,21 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub ListSearchFiltersTheListsToTheObjectsWhoseDefinitionsMatch()
+        DbTools.DataAccess.ExecuteSql("create view ""pear's"" as select * from items where name like 'pear%'")
         Dim f As MainForm = Connect()
+        ' A pattern that is not a regular expression is refused with a message, and the dialog stays.
         Dim m As Modal = Modal.Answer(
             Sub(d)
-                DirectCast(d, FindStringForm).txtFindString.Text = "count\(\*\)"
+                DirectCast(d, FindStringForm).txtFindString.Text = "count\(\*\)|pear("
                 DirectCast(d, FindStringForm).OK_Button.PerformClick()
-            End Sub)
+                DirectCast(d, FindStringForm).txtFindString.Text = "count\(\*\)|pear"
+                DirectCast(d, FindStringForm).OK_Button.PerformClick()
+            End Sub, Modal.Press(DialogResult.OK))
         f.tsmiFind.PerformClick()
         Assert.True(m.Done)
+        Assert.Single(m.Messages)
         Assert.Equal({"item_count"}, Names(f.slgList1))
-        Assert.Empty(Names(f.slgList2))
+        Assert.Equal({"pear's"}, Names(f.slgList2))
 
         m = Modal.Answer(
             Sub(d)
