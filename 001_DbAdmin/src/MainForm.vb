@@ -308,7 +308,7 @@ Public Class MainForm
 
     ''' <summary>
     ''' SelectedValue is the setting's Data member, which GetConnect turns into a connection string.
-    ''' If that fails, the previous connection string stays in place.
+    ''' If that fails, the connection string is emptied, so connecting says so.
     ''' </summary>
     Private Sub tscbConnectSet_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscbConnectSet.SelectedIndexChanged
         Dim cb As ToolStripComboBox = CType(sender, ToolStripComboBox)
@@ -318,7 +318,8 @@ Public Class MainForm
                 DbTools.DataAccess.ConnectionString = SettingConnectForm.GetConnect(CType(combo.SelectedValue, String))
                 DbTools.DataAccess.ChangeActiveSetting()
             Catch ex As Exception
-
+                DbTools.DataAccess.ConnectionString = ""
+                DbTools.DataAccess.ChangeActiveSetting()
             End Try
         Else
             DbTools.DataAccess.ConnectionString = ""

@@ -124,11 +124,14 @@ Public Class SettingConnectForm
     Private Sub txtConnectString_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtConnectString.Validated
         Try
             ' A string the builder rejects is ignored. Assigning the whole string replaces every
-            ' key, so User ID or Password drop out unless typed into it.
+            ' key; the shown string leaves out User ID and Password, so those in their own boxes
+            ' are kept unless the string gives others.
             _connect.ConnectionString = Me.txtConnectString.Text
         Catch ex As Exception
 
         End Try
+        If _connect.UserID = "" AndAlso txtUserId.Text <> "" Then _connect.UserID = txtUserId.Text
+        If _connect.Password = "" AndAlso txtPassword.Text <> "" Then _connect.Password = txtPassword.Text
 
         SetControlValues()
 

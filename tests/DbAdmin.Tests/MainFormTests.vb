@@ -73,6 +73,9 @@ Public Class MainFormTests
                 d.txtSettingName.Text = "test1"
                 d.txtConnectString.Text = "Data Source=127.0.0.1;Initial Catalog=dbadmin_test;User ID=dbadmin;Password=secret"
                 Leave(d.txtConnectString)
+                ' Tabbing on, and back through the shown string, which leaves the credentials out.
+                Leave(d.txtDataSource)
+                Leave(d.txtConnectString)
                 d.btnSave.PerformClick()
                 saved = names()(0)
                 stored = SettingConnectForm.GetConnect(CStr(SettingConnectForm.SettingList.Rows(0)("Data")))
