@@ -39,13 +39,20 @@ Public Class SqlTextForm
 
                 'すでにファイル名が存在する場合、連番を上げる
                 '(子画面に自身が含まれていないため)
-                For Each frmCld As DbAdmin.SqlFormInterface In MdiParent.MdiChildren
-                    Dim fname As String = System.IO.Path.GetFileName(frmCld.FileName)
-                    If value = fname Then
-                        no += 1
-                        value = "新規" & no & ".sql"
-                    End If
-                Next
+                ' The windows are walked again after each raise, as an earlier one may hold the new
+                ' name.
+                Dim raised As Boolean = True
+                Do While raised
+                    raised = False
+                    For Each frmCld As DbAdmin.SqlFormInterface In MdiParent.MdiChildren
+                        Dim fname As String = System.IO.Path.GetFileName(frmCld.FileName)
+                        If value = fname Then
+                            no += 1
+                            value = "新規" & no & ".sql"
+                            raised = True
+                        End If
+                    Next
+                Loop
             End If
 
             _fileName = value
@@ -53,6 +60,11 @@ Public Class SqlTextForm
         End Set
     End Property
     Private _fileName As String
+
+    ''' <summary>
+    ''' Folder this script was last saved to with Save As; Nothing until then.
+    ''' </summary>
+    Private _savePath As String
 
     ''' <summary>
     ''' SQL文
@@ -165,8 +177,10 @@ Public Class SqlTextForm
             End If
 
         Catch ex As Exception
-            ' A failed run unsubscribes too, or every later run would show its messages twice.
+            ' A failed run unsubscribes too, or every later run would show its messages twice, and
+            ' leaves no grid of the run before.
             RemoveHandler DbTools.DataAccess.ConnectionInfoMessage, AddressOf OnInfoMessage
+            pnlGrid.Controls.Clear()
             ' Errors go to the message tab instead of propagating, after any info messages already
             ' received.
             rtbMessage.Text &= ex.Message
@@ -367,8 +381,10 @@ Public Class SqlTextForm
         If ofdSelectFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             'SQL文の保存
             fname = ofdSelectFile.FileName
-            ' The chosen directory becomes the save path that overwrite saves also use.
+            ' The chosen directory becomes the save path, and this script's own folder, that
+            ' overwrite saves use.
             Variable.SavePath = IO.Path.GetDirectoryName(fname)
+            _savePath = Variable.SavePath
             fname = IO.Path.GetFileName(fname)
             ' The name is not blank here, so the numbering in the FileName setter does not apply.
             Me.FileName = fname
@@ -376,6 +392,7 @@ Public Class SqlTextForm
                 DbTools.File.CreateText(ofdSelectFile.FileName, Me.SqlText)
             Catch ex As Exception
                 'ファイル書き込み失敗
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "名前を付けて保存")
             End Try
         End If
     End Sub
@@ -387,13 +404,14 @@ Public Class SqlTextForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub tsmiFileOverwrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiFileOverwrite.Click
-        ' Only the bare file name is kept, so this writes into Variable.SavePath, the directory
-        ' last chosen in Save As, which need not be where this script came from.
-        Dim fname As String = System.IO.Path.Combine(Variable.SavePath, Me.FileName)
+        ' Only the bare file name is kept: a script saved with Save As goes back to that folder,
+        ' any other into Variable.SavePath, the directory last chosen in Save As.
+        Dim fname As String = System.IO.Path.Combine(If(_savePath, Variable.SavePath), Me.FileName)
         Try
             DbTools.File.CreateText(fname, Me.SqlText)
         Catch ex As Exception
             'ファイル書き込み失敗
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "上書き保存")
         End Try
     End Sub
 

@@ -196,6 +196,11 @@ Public Class DatabaseTests
         Assert.True(ed.pnlBottom.Visible)
         ed.tsmiResultHide.PerformClick()
         Assert.False(ed.pnlBottom.Visible)
+        ' A failed run shows only its error, not the grids of the run before.
+        ed.SqlText = "select * from nosuch"
+        ed.tsmiExecute.PerformClick()
+        Assert.Empty(ed.pnlGrid.Controls)
+        Assert.Equal({ed.tpMessage}, ed.tcMain.TabPages.Cast(Of TabPage).ToArray())
 
         ed.SqlText = "DO $$ BEGIN RAISE NOTICE 'hello'; END $$"
         ed.tsmiExecute.PerformClick()

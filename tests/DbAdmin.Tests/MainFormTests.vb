@@ -138,6 +138,19 @@ Public Class MainFormTests
         Assert.Equal("a.sql", ed.Text)
         Assert.Equal(_dir, Variable.SavePath)
         Assert.Equal(ed.SqlText, IO.File.ReadAllText(fname, sjis))
+        ' Another editor saved in another folder: each overwrites its own file, and a failed write
+        ' says so.
+        Dim other As String = Directory.CreateDirectory(Path.Combine(_dir, "other")).FullName
+        Dim second As SqlTextForm = DirectCast(f.MdiChildren(1), SqlTextForm)
+        m = Modal.Answer(Modal.ChooseFile(Path.Combine(other, "b.sql")))
+        second.tsmiFileSaveAsName.PerformClick()
+        Directory.Delete(other, True)
+        m = Modal.Answer(Modal.Press(DialogResult.OK))
+        second.tsmiFileOverwrite.PerformClick()
+        Assert.Single(m.Messages)
+        m = Modal.Answer(Modal.ChooseFile(Path.Combine(other, "c.sql")), Modal.Press(DialogResult.OK))
+        second.tsmiFileSaveAsName.PerformClick()
+        Assert.Single(m.Messages)
         ed.SqlText = "select '表示'"
         ed.tsmiFileOverwrite.PerformClick()
         Assert.Equal(sjis.GetBytes("select '表示'"), IO.File.ReadAllBytes(fname))
