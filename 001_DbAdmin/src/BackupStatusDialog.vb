@@ -30,8 +30,10 @@ Public Class BackupStatusDialog
             ' to them.
             strSQL = ("DELETE FROM " & _tableName) + vbCrLf
 
-            ' Lets the inserts below carry explicit values for an identity column.
-            strSQL += ("SET IDENTITY_INSERT " & _tableName & " ON") + vbCrLf
+            ' Lets the inserts below carry explicit values for an identity column; only a table
+            ' that has one takes the setting, and the script turns it off again at the end.
+            Dim identityIf As String = "IF OBJECTPROPERTY(OBJECT_ID('" & _tableName.Replace("'", "''") & "'), 'TableHasIdentity') = 1 "
+            strSQL += (identityIf & "SET IDENTITY_INSERT " & _tableName & " ON") + vbCrLf
 
             'ファイルに記録
 
@@ -64,8 +66,16 @@ Public Class BackupStatusDialog
                     End If
 
                     ' Every value is written as a quoted string with single quotes doubled, so
-                    ' O'Neil becomes 'O''Neil'; a DBNull value comes out as ''.
-                    c1 += ("'" & dt.Rows(CInt(lngI))(i).ToString.Replace("'", "''") & "'") + vbCrLf
+                    ' O'Neil becomes 'O''Neil'; a DBNull value comes out as NULL, and a date as
+                    ' '2024-01-31T13:45:00.000', which reads the same in every language setting.
+                    Dim value As Object = dt.Rows(CInt(lngI))(i)
+                    If value Is DBNull.Value Then
+                        c1 += "NULL" + vbCrLf
+                    ElseIf TypeOf value Is DateTime Then
+                        c1 += ("'" & CDate(value).ToString("yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture) & "'") + vbCrLf
+                    Else
+                        c1 += ("'" & value.ToString.Replace("'", "''") & "'") + vbCrLf
+                    End If
                 Next i
                 strSQL = ("INSERT INTO " & _tableName) + vbCrLf
 
@@ -85,6 +95,7 @@ Public Class BackupStatusDialog
                 ' zero rows the loop never runs, so there is no division by zero.
                 pgbStatus.Value = CInt((CDbl((lngI + 1)) / allCount) * 100)
             Next lngI
+            File.AppendAllText(sFileName, (identityIf & "SET IDENTITY_INSERT " & _tableName & " OFF") + vbCrLf, enc)
 
             ' After a stop, the rows already written stay in the file, but no completion message
             ' is shown.
@@ -155,13 +166,18 @@ Public Class BackupStatusDialog
             ' FileName was set to "" above, so an empty name means nothing is read.
             Dim fileName As String = ofdSelectFile.FileName
             If fileName <> "" Then
-                Dim allSql As String = File.ReadAllText(fileName)
-                Dim runsql As Boolean = ExecuteSql(allSql)
-                If runsql Then
-                    MsgBox("インポート完了", MsgBoxStyle.Information, "インポート確認")
-                Else
-                    MsgBox("インポート失敗", MsgBoxStyle.Critical, "インポート確認")
-                End If
+                ' A file that cannot be read, or a script the server rejects, is reported too.
+                Try
+                    Dim allSql As String = File.ReadAllText(fileName)
+                    Dim runsql As Boolean = ExecuteSql(allSql)
+                    If runsql Then
+                        MsgBox("インポート完了", MsgBoxStyle.Information, "インポート確認")
+                    Else
+                        MsgBox("インポート失敗", MsgBoxStyle.Critical, "インポート確認")
+                    End If
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, "インポート確認")
+                End Try
             End If
             Me.Close()
         End If

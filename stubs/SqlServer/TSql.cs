@@ -1,8 +1,8 @@
 // Stand-in for SQL Server: turns the T-SQL that the program itself sends into PostgreSQL
 // statements, changing the text only as far as that needs. [name] becomes "name"; statements
-// that T-SQL runs one after another without a semicolon are split; SET IDENTITY_INSERT is
-// dropped; an ALTER VIEW / PROCEDURE / FUNCTION / TRIGGER script (a definition whose CREATE was
-// turned into ALTER) becomes CREATE OR REPLACE. Other SQL is PostgreSQL's own.
+// that T-SQL runs one after another without a semicolon are split; SET IDENTITY_INSERT, alone or
+// behind an IF, is dropped; an ALTER VIEW / PROCEDURE / FUNCTION / TRIGGER script (a definition
+// whose CREATE was turned into ALTER) becomes CREATE OR REPLACE. Other SQL is PostgreSQL's own.
 using System.Text;
 using System.Text.RegularExpressions;
 
@@ -11,12 +11,12 @@ namespace SqlServerStandIn;
 static class TSql
 {
     static readonly HashSet<string> Starters = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
-        { "SELECT", "INSERT", "UPDATE", "DELETE", "SET", "CREATE", "ALTER", "DROP", "TRUNCATE", "DO", "CALL" };
+        { "SELECT", "INSERT", "UPDATE", "DELETE", "SET", "CREATE", "ALTER", "DROP", "TRUNCATE", "DO", "CALL", "IF" };
     static readonly HashSet<string> BeforeQuery = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "UNION", "ALL", "EXCEPT", "INTERSECT", "AS" };
     static readonly HashSet<string> Enclosing = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
         { "WITH", "EXPLAIN" };
-    static readonly Regex IdentityInsert = new Regex(@"^SET\s+IDENTITY_INSERT\b", RegexOptions.IgnoreCase);
+    static readonly Regex IdentityInsert = new Regex(@"^(IF\b.*\s)?SET\s+IDENTITY_INSERT\b", RegexOptions.IgnoreCase);
     static readonly Regex Alter = new Regex(@"^ALTER\s+(OR\s+REPLACE\s+)?(VIEW|PROCEDURE|PROC|FUNCTION|TRIGGER)\b", RegexOptions.IgnoreCase);
     static readonly Regex Leading = new Regex(@"^(\s+|--[^\n]*(\n|$)|/\*.*?\*/)*", RegexOptions.Singleline);
 
@@ -134,6 +134,9 @@ static class TSql
                 return !Enclosing.Contains(first) && !(Has(words, "TRIGGER") && !Has(words, "EXECUTE")) && !Has(words, "RULE");
             case "DO":
                 return !Has(words, "CONFLICT") && !Has(words, "RULE");
+            case "IF":
+                // Not the IF [NOT] EXISTS of a DDL statement.
+                return !Has(words, "CREATE") && !Has(words, "DROP") && !Has(words, "ALTER");
             default:
                 return true;
         }

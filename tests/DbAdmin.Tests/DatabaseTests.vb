@@ -361,20 +361,31 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub ATableExportedAndImportedBackHoldsTheSameRows()
+        DbTools.DataAccess.ExecuteSql("update tags set tag = null where id = 2")
         Dim f As MainForm = Connect()
         Dim script As String = Path.Combine(_dir, "tags_Export.sql")
         Dim m As Modal = Modal.Answer(Modal.ChooseFile(script), Modal.Press(DialogResult.OK))
         TreeMenu(f.silObjects.tsmiTblNameExport, Node(f, 0, "tags"))
         Pump(Function() m.Done AndAlso Not Application.OpenForms.OfType(Of BackupStatusDialog).Any(Function(d) d.Visible))
         Assert.Equal({"エクスポート完了"}, m.Messages.ToArray())
-        Assert.True(IO.File.Exists(script))
+        Assert.EndsWith("SET IDENTITY_INSERT tags OFF" & vbCrLf, IO.File.ReadAllText(script))
 
         DbTools.DataAccess.ExecuteSql("delete from tags where id = 1" & vbLf & "update tags set tag = 'changed'")
-        m = Modal.Answer(Modal.Press(DialogResult.Yes), Modal.ChooseFile(script), Modal.Press(DialogResult.OK))
-        TreeMenu(f.silObjects.tsmiTblNameInport, Node(f, 0, "tags"))
-        Pump(Function() m.Done AndAlso Not Application.OpenForms.OfType(Of BackupStatusDialog).Any(Function(d) d.Visible))
-        Assert.Equal({"現在のデータは削除されます。続行しますか？", "インポート完了"}, m.Messages.ToArray())
-        Assert.Equal({"1|red", "2|green"}, Rows("select id, tag from tags order by id"))
+        Dim import As Func(Of String, String()) =
+            Function(file)
+                m = Modal.Answer(Modal.Press(DialogResult.Yes), Modal.ChooseFile(file), Modal.Press(DialogResult.OK))
+                TreeMenu(f.silObjects.tsmiTblNameInport, Node(f, 0, "tags"))
+                Pump(Function() m.Done AndAlso Not Application.OpenForms.OfType(Of BackupStatusDialog).Any(Function(d) d.Visible))
+                Return m.Messages.ToArray()
+            End Function
+        Assert.Equal({"現在のデータは削除されます。続行しますか？", "インポート完了"}, import(script))
+        Assert.Equal({"1|False|red", "2|True|"}, Rows("select id, tag is null, tag from tags order by id"))
+
+        ' A file that is not there, and a server that refuses the login, are reported.
+        Assert.Contains("none.sql", import(Path.Combine(_dir, "none.sql"))(1))
+        DbTools.DataAccess.Password = "wrong"
+        DbTools.DataAccess.ChangeActiveSetting()
+        Assert.Equal("インポート失敗", import(script)(1))
     End Sub
 
     <Fact>
