@@ -451,6 +451,10 @@ Public Class SystemInfoTreeView
         ' Nodes(0) exists because step 0 has always rebuilt the three roots by the time this runs.
         tvTables.TopNode = tvTables.Nodes(0)
         pbProgress.Visible = False
+        ' A load that failed on its way (the server went away, say) says why.
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, "接続エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
     End Sub
 
     Private Sub bwSetTreeView_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bwSetTreeView.ProgressChanged

@@ -122,6 +122,18 @@ Public Class DatabaseTests
         Pump(Function() Not f.silObjects.bwSetTreeView.IsBusy)
         Assert.Equal({"items", "tags"}, Texts(roots(0).Nodes))
         Assert.Equal({"add_item", "item_count", "items_touch", "items_trg"}, Texts(roots(2).Nodes))
+
+        ' A tree load that the server fails part way says why.
+        DbTools.DataAccess.ExecuteSql("alter view sys.columns rename to columns_away")
+        Try
+            Dim m As Modal = Modal.Answer(Modal.Press(DialogResult.OK))
+            f.tsbConnect.PerformClick()
+            f.tsbConnect.PerformClick()
+            Pump(Function() m.Done)
+            Assert.Contains("sys.columns", m.Messages.Single())
+        Finally
+            DbTools.DataAccess.ExecuteSql("alter view sys.columns_away rename to columns")
+        End Try
     End Sub
 
     <Fact>
