@@ -2,4 +2,4 @@
 # Builds and starts the program under Mono (under Xvfb when there is no display), with the
 # stand-ins it needs. Config.xml is read from and written to the current folder.
 source "$(dirname "$0")/setup.sh"
-mono "$ROOT/001_DbAdmin/src/bin/Debug/DbAdmin.exe" "$@"
+mono "$ROOT/DbAdmin/bin/Debug/DbAdmin.exe" "$@"
