@@ -33,7 +33,7 @@ Public Class FilterDialog
         Try
             ' Only OK writes the built filter to the table's DefaultView; a rejected expression
             ' shows its message here and leaves the dialog open.
-            _srcTable.DefaultView.RowFilter = TmpFileterStringGet()
+            _srcTable.DefaultView.RowFilter = TmpFilterStringGet()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", _
                 MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -94,7 +94,7 @@ Public Class FilterDialog
         txtFilterString.Text = _srcTable.DefaultView.RowFilter
     End Sub
 
-    Private Function TmpFileterStringGet() As String
+    Private Function TmpFilterStringGet() As String
         ' Only the selected tab's settings count; the other tabs are ignored, and an empty result
         ' clears the filter.
         Dim curTabName As String = Me.tabcSettings.SelectedTab.Name
@@ -128,7 +128,7 @@ Public Class FilterDialog
 
     Private Sub btnTmpSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTmpSet.Click
         Try
-            _srcView.RowFilter = TmpFileterStringGet()
+            _srcView.RowFilter = TmpFilterStringGet()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー", _
                 MessageBoxButtons.OK, MessageBoxIcon.Warning)

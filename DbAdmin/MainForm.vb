@@ -78,7 +78,7 @@ Public Class MainForm
         ' Lets a connection opened elsewhere update the setting combo and the connect button.
         AddHandler DbTools.DataAccess.ConnectionStateChange, AddressOf OnConnectionStateChange
         ' 接続設定一覧コンボボックスリスト作成
-        SettingConnectForm.InitalizeClass()
+        SettingConnectForm.InitializeClass()
         With Me.tscbConnectSet.ComboBox
             .DisplayMember = "Name"
             .ValueMember = "Data"
@@ -590,7 +590,7 @@ Public Class MainForm
         Me.LayoutMdi(MdiLayout.Cascade)
     End Sub
 
-    Private Sub TileVerticleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TileVerticalToolStripMenuItem.Click
+    Private Sub TileVerticalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TileVerticalToolStripMenuItem.Click
         Me.LayoutMdi(MdiLayout.TileVertical)
     End Sub
 

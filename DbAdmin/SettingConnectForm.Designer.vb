@@ -42,7 +42,7 @@ Partial Class SettingConnectForm
         Me.lblCatalog = New System.Windows.Forms.Label
         Me.txtCatalog = New System.Windows.Forms.TextBox
         Me.lblDataSource = New System.Windows.Forms.Label
-        Me.lblConncetString = New System.Windows.Forms.Label
+        Me.lblConnectString = New System.Windows.Forms.Label
         Me.pnlName = New System.Windows.Forms.Panel
         Me.btnNameChange = New System.Windows.Forms.Button
         Me.txtSettingName = New System.Windows.Forms.TextBox
@@ -134,7 +134,7 @@ Partial Class SettingConnectForm
         Me.pnlParameter.Controls.Add(Me.lblCatalog)
         Me.pnlParameter.Controls.Add(Me.txtCatalog)
         Me.pnlParameter.Controls.Add(Me.lblDataSource)
-        Me.pnlParameter.Controls.Add(Me.lblConncetString)
+        Me.pnlParameter.Controls.Add(Me.lblConnectString)
         Me.pnlParameter.Location = New System.Drawing.Point(0, 46)
         Me.pnlParameter.Name = "pnlParameter"
         Me.pnlParameter.Size = New System.Drawing.Size(413, 274)
@@ -268,14 +268,14 @@ Partial Class SettingConnectForm
         Me.lblDataSource.TabIndex = 4
         Me.lblDataSource.Text = "接続先"
         '
-        'lblConncetString
+        'lblConnectString
         '
-        Me.lblConncetString.AutoSize = True
-        Me.lblConncetString.Location = New System.Drawing.Point(3, 6)
-        Me.lblConncetString.Name = "lblConncetString"
-        Me.lblConncetString.Size = New System.Drawing.Size(65, 12)
-        Me.lblConncetString.TabIndex = 3
-        Me.lblConncetString.Text = "接続文字列"
+        Me.lblConnectString.AutoSize = True
+        Me.lblConnectString.Location = New System.Drawing.Point(3, 6)
+        Me.lblConnectString.Name = "lblConnectString"
+        Me.lblConnectString.Size = New System.Drawing.Size(65, 12)
+        Me.lblConnectString.TabIndex = 3
+        Me.lblConnectString.Text = "接続文字列"
         '
         'pnlName
         '
@@ -365,7 +365,7 @@ Partial Class SettingConnectForm
     Friend WithEvents pnlSetting As System.Windows.Forms.Panel
     Friend WithEvents lblCatalog As System.Windows.Forms.Label
     Friend WithEvents lblDataSource As System.Windows.Forms.Label
-    Friend WithEvents lblConncetString As System.Windows.Forms.Label
+    Friend WithEvents lblConnectString As System.Windows.Forms.Label
     Friend WithEvents txtCatalog As System.Windows.Forms.TextBox
     Friend WithEvents txtDataSource As System.Windows.Forms.TextBox
     Friend WithEvents txtConnectString As System.Windows.Forms.TextBox

@@ -54,7 +54,7 @@ Public Class SettingConnectForm
 
     End Sub
 
-    Public Shared Sub InitalizeClass()
+    Public Shared Sub InitializeClass()
 
         If _isInit = True Then Exit Sub
 
@@ -83,7 +83,7 @@ Public Class SettingConnectForm
 
         ' SettingList must be loaded before DispCurrentSetting binds the list to it.
         If _isInit = False Then
-            InitalizeClass()
+            InitializeClass()
         End If
 
         dlg.DispCurrentSetting()

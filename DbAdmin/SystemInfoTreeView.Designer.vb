@@ -33,7 +33,7 @@ Partial Class SystemInfoTreeView
         Me.tsmiTblInsert = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiTblUpdate = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiTblNameExport = New System.Windows.Forms.ToolStripMenuItem()
-        Me.tsmiTblNameInport = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tsmiTblNameImport = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmsField = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.tsmiFieldNameCopy = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmsFolder = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -73,7 +73,7 @@ Partial Class SystemInfoTreeView
         '
         'cmsTable
         '
-        Me.cmsTable.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiTblNameCopy, Me.ToolStripSeparator1, Me.tsmiTblSelect, Me.tsmiTblInsert, Me.tsmiTblUpdate, Me.tsmiTblNameExport, Me.tsmiTblNameInport})
+        Me.cmsTable.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiTblNameCopy, Me.ToolStripSeparator1, Me.tsmiTblSelect, Me.tsmiTblInsert, Me.tsmiTblUpdate, Me.tsmiTblNameExport, Me.tsmiTblNameImport})
         Me.cmsTable.Name = "cmsNamesList"
         Me.cmsTable.Size = New System.Drawing.Size(149, 142)
         '
@@ -115,11 +115,11 @@ Partial Class SystemInfoTreeView
         Me.tsmiTblNameExport.Size = New System.Drawing.Size(148, 22)
         Me.tsmiTblNameExport.Text = "エクスポート"
         '
-        'tsmiTblNameInport
+        'tsmiTblNameImport
         '
-        Me.tsmiTblNameInport.Name = "tsmiTblNameInport"
-        Me.tsmiTblNameInport.Size = New System.Drawing.Size(148, 22)
-        Me.tsmiTblNameInport.Text = "インポート"
+        Me.tsmiTblNameImport.Name = "tsmiTblNameImport"
+        Me.tsmiTblNameImport.Size = New System.Drawing.Size(148, 22)
+        Me.tsmiTblNameImport.Text = "インポート"
         '
         'cmsField
         '
@@ -211,7 +211,7 @@ Partial Class SystemInfoTreeView
     Friend WithEvents tsmiTblInsert As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiTblUpdate As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiTblNameExport As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tsmiTblNameInport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiTblNameImport As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmsField As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents tsmiFieldNameCopy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiTblNameCopy As System.Windows.Forms.ToolStripMenuItem

@@ -585,7 +585,7 @@ Public Class SystemInfoTreeView
 
     End Sub
 
-    Private Sub tsmiTblNameInport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTblNameInport.Click
+    Private Sub tsmiTblNameImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTblNameImport.Click
         Dim node As TreeNode = CType(CType(sender, ToolStripMenuItem).Owner.Tag, TreeNode)
 
         'バックアップ画面を開く前に設定すべき事

@@ -386,7 +386,7 @@ Public Class DatabaseTests
         Dim import As Func(Of String, String()) =
             Function(file)
                 m = Modal.Answer(Modal.Press(DialogResult.Yes), Modal.ChooseFile(file), Modal.Press(DialogResult.OK))
-                TreeMenu(f.silObjects.tsmiTblNameInport, Node(f, 0, "tags"))
+                TreeMenu(f.silObjects.tsmiTblNameImport, Node(f, 0, "tags"))
                 Pump(Function() m.Done AndAlso Not Application.OpenForms.OfType(Of BackupStatusDialog).Any(Function(d) d.Visible))
                 Return m.Messages.ToArray()
             End Function
