@@ -243,25 +243,25 @@ Public Class MainForm
             ' match. For keys A and B the filter becomes "name In ('A','B')"; a quote in a name is
             ' doubled, so O'B gives 'O''B'.
             If dc IsNot Nothing AndAlso dc.Count > 0 Then
-                Dim sort As String = "name In ("
+                Dim filter As String = "name In ("
                 Dim first As Boolean = True
                 For Each de As DictionaryEntry In dc
                     If first Then
-                        sort += "'" & CStr(de.Key).Replace("'", "''") & "'"
+                        filter += "'" & CStr(de.Key).Replace("'", "''") & "'"
                         first = False
                     Else
-                        sort += ",'" & CStr(de.Key).Replace("'", "''") & "'"
+                        filter += ",'" & CStr(de.Key).Replace("'", "''") & "'"
                     End If
                 Next
-                sort += ")"
+                filter += ")"
                 ' The main menu search applies the same filter to both lists.
                 If tsmi Is tsmiFind Then
                     dt = CType(slgList1.DataSource, System.Data.DataTable)
-                    dt.DefaultView.RowFilter = sort
+                    dt.DefaultView.RowFilter = filter
                     dt = CType(slgList2.DataSource, System.Data.DataTable)
-                    dt.DefaultView.RowFilter = sort
+                    dt.DefaultView.RowFilter = filter
                 Else
-                    dt.DefaultView.RowFilter = sort
+                    dt.DefaultView.RowFilter = filter
                 End If
             ElseIf dc IsNot Nothing AndAlso dc.Count = 0 Then
                 MessageBox.Show("見つかりませんでした。", title, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -299,9 +299,9 @@ Public Class SettingConnectForm
         End If
         With SettingList
 
-            Dim style As String
+            Dim connectString As String
             ' The stored string keeps User ID and Password, unlike the displayed one.
-            style = Me._connect.ConnectionString
+            connectString = Me._connect.ConnectionString
 
             Select Case EditMode
                 Case 0
@@ -337,7 +337,7 @@ Public Class SettingConnectForm
             End If
 
             row("Name") = Me.txtSettingName.Text
-            row("Data") = _crypt.EncryptData(style)
+            row("Data") = _crypt.EncryptData(connectString)
 
 
             .AcceptChanges()

@@ -69,21 +69,21 @@ Public Class Crypt
       With Me._des
          Dim ms As New MemoryStream
          'CryptoStreamオブジェクトの作成
-         Dim decStr As New CryptoStream(ms, .CreateEncryptor(), CryptoStreamMode.Write)
+         Dim encStr As New CryptoStream(ms, .CreateEncryptor(), CryptoStreamMode.Write)
          Try
             ' msgをstreamに書き込む
-            decStr.Write(byteMsg, 0, byteMsg.Length)
+            encStr.Write(byteMsg, 0, byteMsg.Length)
             'バッファ内のデータをフラッシュする
-            decStr.FlushFinalBlock()
+            encStr.FlushFinalBlock()
             ' 暗号化されたデータを取得
             retStr = Convert.ToBase64String(ms.ToArray)
          Catch ex As Exception
-            decStr = Nothing
+            encStr = Nothing
             ms = Nothing
          Finally
             ' 閉じる
-            If decStr IsNot Nothing Then
-               decStr.Close()
+            If encStr IsNot Nothing Then
+               encStr.Close()
             End If
             If ms IsNot Nothing Then
                ms.Close()
@@ -116,21 +116,21 @@ Public Class Crypt
       With Me._des
          Dim ms As New MemoryStream
          'CryptoStreamオブジェクトの作成
-         Dim encStr As New CryptoStream(ms, .CreateDecryptor(), CryptoStreamMode.Write)
+         Dim decStr As New CryptoStream(ms, .CreateDecryptor(), CryptoStreamMode.Write)
          Try
             ' msgをstreamに書き込む
-            encStr.Write(byteMsg, 0, byteMsg.Length)
+            decStr.Write(byteMsg, 0, byteMsg.Length)
             'バッファ内のデータをフラッシュする
-            encStr.FlushFinalBlock()
+            decStr.FlushFinalBlock()
             ' 復号化されたデータを取得
             retStr = System.Text.Encoding.Unicode.GetString(ms.ToArray)
          Catch ex As Exception
-            encStr = Nothing
+            decStr = Nothing
             ms = Nothing
          Finally
             ' 閉じる
-            If encStr IsNot Nothing Then
-               encStr.Close()
+            If decStr IsNot Nothing Then
+               decStr.Close()
             End If
             If ms IsNot Nothing Then
                ms.Close()

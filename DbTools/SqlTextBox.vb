@@ -451,7 +451,7 @@ Public NotInheritable Class SqlTextBox
     ''' Keywords, functions, separators and line comments are searched in the visible substring
     ''' only.
     ''' </summary>
-    Private Sub _CheckArea(ByVal txt As String, ByVal ofst As String)
+    Private Sub _CheckArea(ByVal txt As String, ByVal ofst As Integer)
 
         Dim mc As MatchCollection
         For Each rx As Regex In _checkWords1
@@ -696,46 +696,46 @@ Public NotInheritable Class SqlTextBox
         ar = Me.ClientRectangle
         cp = ar.Location
         cv = New Point(Me.ClientRectangle.Size)
-        ' re is the character at the top-left of the client area, and rs is one past the character
+        ' rs is the character at the top-left of the client area, and re is one past the character
         ' at the bottom-right.
-        re = Me.GetCharIndexFromPosition(cp)
-        rs = Me.GetCharIndexFromPosition(cv) + 1
+        rs = Me.GetCharIndexFromPosition(cp)
+        re = Me.GetCharIndexFromPosition(cv) + 1
 
         ' Set by a font change or an undo: recolour everything visible, resetting gaps.
         If _redraw Then
-            ChangeColorWords(re, rs, ctxt, True)
-            checkLastStart = re
-            checkLastEnd = rs
+            ChangeColorWords(rs, re, ctxt, True)
+            checkLastStart = rs
+            checkLastEnd = re
             checkLastText = ctxt
             _redraw = False
         Else
-            If checkLastStart <> re OrElse _
-               checkLastEnd <> rs OrElse _
+            If checkLastStart <> rs OrElse _
+               checkLastEnd <> re OrElse _
                checkLastText <> ctxt Then
                 eq = False
                 Dim f, t As Integer
-                t = re : f = rs
+                f = rs : t = re
                 ' Same text, only scrolled: colour just the newly exposed part, starting or ending
                 ' at the old range edge.
                 If checkLastText = ctxt Then
-                    If re < checkLastEnd And checkLastEnd < rs Then
-                        t = checkLastEnd
+                    If rs < checkLastEnd And checkLastEnd < re Then
+                        f = checkLastEnd
                     End If
-                    If re < checkLastStart And checkLastStart < rs Then
-                        f = checkLastStart
+                    If rs < checkLastStart And checkLastStart < re Then
+                        t = checkLastStart
                     End If
                     ' The new range lies inside the old one, so it is already coloured.
-                    If checkLastStart <= re And re <= checkLastEnd And _
-                       checkLastStart <= rs And rs <= checkLastEnd Then
+                    If checkLastStart <= rs And rs <= checkLastEnd And _
+                       checkLastStart <= re And re <= checkLastEnd Then
                         Exit Sub
                     End If
                 Else
                     ' Text changed, so gaps between matches must be reset to ForeColor.
                     eq = True
                 End If
-                ChangeColorWords(t, f, ctxt, eq)
-                checkLastStart = re
-                checkLastEnd = rs
+                ChangeColorWords(f, t, ctxt, eq)
+                checkLastStart = rs
+                checkLastEnd = re
                 checkLastText = ctxt
             End If
         End If
