@@ -25,7 +25,6 @@ Public Class BackupStatusDialog
             Dim strSQL As String
 
             c1 = ""
-            strSQL = ""
             ' The script clears the table first, so running it replaces the rows instead of adding
             ' to them.
             strSQL = ("DELETE FROM " & _tableName) + vbCrLf
@@ -37,14 +36,13 @@ Public Class BackupStatusDialog
 
             'ファイルに記録
 
-            Dim sFileName As String = fileName
             ' AppendAllText adds to an existing file, so an old file is removed first to keep its
             ' contents out of the script.
             If (File.Exists(fileName)) Then
                 File.Delete(fileName)
             End If
             Dim enc As Encoding = Encoding.GetEncoding("utf-8")
-            File.AppendAllText(sFileName, strSQL, enc)
+            File.AppendAllText(fileName, strSQL, enc)
 
             ''レコード数表示、プログレスバー初期化
             Dim allCount As Long = dt.Rows.Count
@@ -87,7 +85,7 @@ Public Class BackupStatusDialog
                 c1 = ""
 
                 ''ファイルに記録
-                File.AppendAllText(sFileName, strSQL, enc)
+                File.AppendAllText(fileName, strSQL, enc)
 
                 ''レコード数表示、プログレスバー更新
                 lblCount.Text = CStr(lngI + 1) + "/" + allCount.ToString + "件"
@@ -95,7 +93,7 @@ Public Class BackupStatusDialog
                 ' zero rows the loop never runs, so there is no division by zero.
                 pgbStatus.Value = CInt((CDbl((lngI + 1)) / allCount) * 100)
             Next lngI
-            File.AppendAllText(sFileName, (identityIf & "SET IDENTITY_INSERT " & _tableName & " OFF") + vbCrLf, enc)
+            File.AppendAllText(fileName, (identityIf & "SET IDENTITY_INSERT " & _tableName & " OFF") + vbCrLf, enc)
 
             ' After a stop, the rows already written stay in the file, but no completion message
             ' is shown.

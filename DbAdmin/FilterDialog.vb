@@ -53,7 +53,7 @@ Public Class FilterDialog
     Public Shared Sub ShowSet(ByRef dt As DataTable)
         With My.Forms.FilterDialog
             .srcTable = dt
-            Dim res As DialogResult = .ShowDialog()
+            .ShowDialog()
             ' The form is a reused default instance, so the grid is unbound after each use.
             .srcTable = Nothing
         End With

@@ -328,11 +328,8 @@ Public Class SettingConnectForm
             End Select
 
             If row Is Nothing Then
-                Select Case EditMode
-                    Case Else
-                        msg = "変更レコードが見つかりません"
-                        MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                End Select
+                msg = "変更レコードが見つかりません"
+                MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 

@@ -285,7 +285,6 @@ Public Class SqlTextForm
 
         'カーソル位置を保持
         Dim strt As Integer = rtbSQL.SelectionStart
-        Dim len As Integer = rtbSQL.SelectionLength
 
         ' With Reverse, Find looks only in the text before the caret and selects the last match
         ' found there.
@@ -316,7 +315,6 @@ Public Class SqlTextForm
 
         'カーソル位置を保持
         Dim strt As Integer = rtbSQL.SelectionStart
-        Dim len As Integer = rtbSQL.SelectionLength
 
         ' Searches from the caret to the end of the text; a match becomes the new selection.
         If rtbSQL.Find(_findTarget, strt, RichTextBoxFinds.None) = -1 Then

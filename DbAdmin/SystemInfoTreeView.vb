@@ -40,7 +40,7 @@ Public Class SystemInfoTreeView
         ' All three roots share the key "1", so a top-level Nodes.Find("1", False) returns exactly
         ' these three in insertion order: index 0 tables, 1 views, 2 stored routines. Their
         ' Integer Tags keep them apart from tables and columns (Nothing) and folders (String).
-        node = tvTables.Nodes.Add(CType(1, String), "テーブル")
+        node = tvTables.Nodes.Add("1", "テーブル")
         node.ContextMenuStrip = Me.cmsFolder
         node.StateImageIndex = 2
         node.Expand()
@@ -48,13 +48,13 @@ Public Class SystemInfoTreeView
 
         _TableNode = node
 
-        node = tvTables.Nodes.Add(CType(1, String), "ビュー")
+        node = tvTables.Nodes.Add("1", "ビュー")
         node.ContextMenuStrip = Me.cmsFolder
         node.StateImageIndex = 2
         node.Expand()
         node.Tag = 1
 
-        node = tvTables.Nodes.Add(CType(1, String), "ストアド")
+        node = tvTables.Nodes.Add("1", "ストアド")
         node.ContextMenuStrip = Me.cmsFolder
         node.StateImageIndex = 2
         node.Expand()
@@ -70,7 +70,7 @@ Public Class SystemInfoTreeView
 
         If ds Is Nothing Then Return
 
-        Dim nodes() As TreeNode = tvTables.Nodes.Find(CType(1, String), False)
+        Dim nodes() As TreeNode = tvTables.Nodes.Find("1", False)
         If nodes.Length = 3 Then
             CreateTableNodes(ds, nodes(0)) 'テーブルと列を廻って展開する
             nodes(0).Expand() '展開する
@@ -84,7 +84,7 @@ Public Class SystemInfoTreeView
 
         If ds Is Nothing Then Return
 
-        Dim nodes() As TreeNode = tvTables.Nodes.Find(CType(1, String), False)
+        Dim nodes() As TreeNode = tvTables.Nodes.Find("1", False)
         If nodes.Length = 3 Then
             CreateTableNodes(ds, nodes(0)) 'テーブルと列を廻って展開する
             nodes(0).Expand() '展開する
@@ -149,7 +149,7 @@ Public Class SystemInfoTreeView
     Private Sub SetObjects(ByVal idx As Integer, ByVal dt As DataTable)
         If dt Is Nothing Then Return
 
-        Dim nodes() As TreeNode = tvTables.Nodes.Find(CType(1, String), False)
+        Dim nodes() As TreeNode = tvTables.Nodes.Find("1", False)
         If nodes.Length > idx Then
             CreateObjectNodes(dt, nodes(idx)) 'オブジェクトを設定する
             nodes(idx).Expand() '展開する
@@ -333,7 +333,7 @@ Public Class SystemInfoTreeView
     Private Sub tsmiFolderMake_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiFolderMake.Click
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Dim node As TreeNode = CType(tsmi.Owner.Tag, TreeNode)
-        Dim nd As New TreeNode
+        Dim nd As TreeNode
         ' A folder is an empty-text node at the top with Tag "Edit". Tree-wide LabelEdit is
         ' limited by BeforeLabelEdit to "Edit" nodes.
         nd = node.Nodes.Insert(0, "")
@@ -413,8 +413,6 @@ Public Class SystemInfoTreeView
             Loop
             ' Children are moved out first, so removing the folder loses no objects.
             nodeP.Nodes.Remove(nodeF)
-            With nodeP.TreeView
-            End With
         Finally
             Win32.LockWindowUpdate(IntPtr.Zero)
         End Try
@@ -552,14 +550,8 @@ Public Class SystemInfoTreeView
     End Sub
 
     Private Sub tsmiTblNameExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiTblNameExport.Click
-        Dim sql As String
-        Dim sqlFrom As String
         Dim sqlSelect As String
-        Dim n As Integer = CType(CType(sender, ToolStripMenuItem).Tag, Integer)
         Dim node As TreeNode = CType(CType(sender, ToolStripMenuItem).Owner.Tag, TreeNode)
-
-        'SQL文を設定する
-        sql = ""
 
         'SELECT 文の部分
         sqlSelect = ""
@@ -572,9 +564,6 @@ Public Class SystemInfoTreeView
             ' For columns a and b the list is "[a]" and ", [b]", each ending in a line break.
             sqlSelect &= "[" & chldNode.Text & "]" & vbCrLf
         Next
-
-        '先頭の句
-        sqlFrom = ""
 
         'バックアップ画面を開く前に設定すべき事
         ' バックアップ・リストア画面を設定する

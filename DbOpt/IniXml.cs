@@ -150,7 +150,6 @@ namespace DbOpt
         private XmlNode AppendNode(string sctn, string idnt)
         {
             XmlNode xn, xm;
-            XmlNode ret = null;
 
             xn = _xml.DocumentElement.SelectSingleNode(sctn);
             if (xn == null)
@@ -165,8 +164,7 @@ namespace DbOpt
                 xm = _xml.CreateElement(idnt);
                 xn.AppendChild(xm);
             }
-            ret = xm;
-            return ret;
+            return xm;
         }
 
         #region 文字列の読み書き

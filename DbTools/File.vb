@@ -13,20 +13,17 @@ Public Class File
    ''' <param name="text">書き込む文字列</param>
    Public Shared Function CreateText(fileName As String, text As String) As Boolean
 
-      Dim ret As Boolean
-
-      ' Getバイト配列にDefaultエンコードでGet(Shift_JIS)
+      ' Shift_JIS でバイト配列にする
       Dim enc As Encoding = Encoding.GetEncoding("shift_jis")
 
       '書き込むファイルが既に存在している場合は、上書きする
       Using fs As FileStream = New FileStream(fileName, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
-         'GetRowデータの書込
-         Dim header() As Byte = enc.GetBytes(text)
-         fs.Write(header, 0, header.Length)
+         'データの書込
+         Dim bytes() As Byte = enc.GetBytes(text)
+         fs.Write(bytes, 0, bytes.Length)
       End Using
-      ret = True
 
-      Return ret
+      Return True
    End Function
 
 End Class

@@ -558,7 +558,6 @@ Public NotInheritable Class SqlTextBox
 
         Dim pt As New _POINT
         Dim p As IntPtr = Nothing
-        Dim cf As New CHARFORMAT
 
         Try
             pt.x = _scrPos.X
@@ -592,7 +591,6 @@ Public NotInheritable Class SqlTextBox
             Dim hnd As New HandleRef(Me, Me.Handle)
             LockWindowUpdate(hnd.Handle)
 
-            Const CFE_AUTOCOLOR As Integer = &H40000000
             ' With flg set, painting starts from idxS, so the text before the first match, or the
             ' whole range when nothing matches, is reset too.
             Dim clast As Integer = If(flg, idxS, -1)
@@ -693,9 +691,6 @@ Public NotInheritable Class SqlTextBox
         Static checkLastStart As Integer = -1
         Static checkLastEnd As Integer = -1
         Static checkLastText As String = ""
-        ar = Me.ClientRectangle
-        cp = ar.Location
-        cv = New Point(Me.ClientRectangle.Size)
         ' rs is the character at the top-left of the client area, and re is one past the character
         ' at the bottom-right.
         rs = Me.GetCharIndexFromPosition(cp)

@@ -119,7 +119,6 @@ Public Class SystemData
 
     Public Shared Function GetTableInfo() As DataSet
         Dim ds As DataSet = Nothing
-        Dim dt As DataTable = Nothing
         Dim s As String = ""
         s = "select object_id, name, type, create_date, modify_date from sys.tables "
         ' Two statements in one batch give two result tables: the tables first, then their
