@@ -304,10 +304,10 @@ Public Class SqlTextForm
         FindNext()
     End Sub
 
-    '''' <summary>
-    '''' 文字の検索(後)
-    '''' </summary>
-    '''' <remarks></remarks>
+    ''' <summary>
+    ''' 文字の検索(後)
+    ''' </summary>
+    ''' <remarks></remarks>
     Public Sub FindNext()
         If (String.IsNullOrEmpty(_findTarget)) Then
             Return
@@ -322,12 +322,12 @@ Public Class SqlTextForm
         End If
     End Sub
 
-    '''' <summary>
-    '''' キー動作
-    '''' </summary>
-    '''' <param name="sender"></param>
-    '''' <param name="e"></param>
-    '''' <remarks></remarks>
+    ''' <summary>
+    ''' キー動作
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
     Private Sub rtbSQL_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles rtbSQL.KeyDown
         Dim tbx As TextBoxBase = sender
 
