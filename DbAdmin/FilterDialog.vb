@@ -140,7 +140,7 @@ Public Class FilterDialog
         _srcView.RowFilter = ""
     End Sub
 
-    Private Sub btnNameListClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub btnNameList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                 Handles btnNameAddName.Click, btnNameListClear.Click
         Dim ctrl As Control = DirectCast(sender, Control)
         Dim cno As Integer = CType(ctrl.Tag, Integer)
