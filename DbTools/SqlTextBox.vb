@@ -692,9 +692,10 @@ Public NotInheritable Class SqlTextBox
         Static checkLastEnd As Integer = -1
         Static checkLastText As String = ""
         ' rs is the character at the top-left of the client area, and re is one past the character
-        ' at the bottom-right.
+        ' at the bottom-right. For a point past the end of the text Mono gives the text's length,
+        ' where Windows gives its last character, so re stops at the end of the text.
         rs = Me.GetCharIndexFromPosition(cp)
-        re = Me.GetCharIndexFromPosition(cv) + 1
+        re = Math.Min(Me.GetCharIndexFromPosition(cv) + 1, ctxt.Length)
 
         ' Set by a font change or an undo: recolour everything visible, resetting gaps.
         If _redraw Then

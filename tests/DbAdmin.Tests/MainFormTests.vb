@@ -168,6 +168,15 @@ Public Class MainFormTests
         ed.tsmiPaste.PerformClick()
         Assert.Equal("select '表示'", ed.SqlText)
 
+        ' More lines than the editor shows, the caret at the end: the scrolled view is painted and
+        ' coloured, and the program goes on.
+        Dim longText As String = String.Join(vbLf, Enumerable.Repeat("select * from t where a = 'x' -- n", 60))
+        ed.SqlText = longText
+        ed.rtbSQL.Select(longText.Length, 0)
+        ed.rtbSQL.ScrollToCaret()
+        Application.DoEvents()
+        Assert.Equal(longText, ed.SqlText)
+
         f.CloseAllToolStripMenuItem.PerformClick()
         Assert.Empty(f.MdiChildren)
     End Sub
