@@ -313,6 +313,12 @@ Public Class MainForm
     Private Sub tscbConnectSet_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscbConnectSet.SelectedIndexChanged
         Dim cb As ToolStripComboBox = CType(sender, ToolStripComboBox)
         Dim combo As ComboBox = cb.ComboBox
+        ' Mono raises this again, with the same setting still selected, each time the settings
+        ' table accepts changes (保存, 名称変更 and 削除 in SettingConnectForm): only another
+        ' setting counts.
+        Static shown As DataRowView = Nothing
+        If combo.SelectedItem Is shown Then Exit Sub
+        shown = CType(combo.SelectedItem, DataRowView)
         If combo.SelectedIndex <> -1 Then
             Try
                 DbTools.DataAccess.ConnectionString = SettingConnectForm.GetConnect(CType(combo.SelectedValue, String))
@@ -568,6 +574,11 @@ Public Class MainForm
 
     Private Sub tsmiSettingConnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSettingConnect.Click
         SettingConnectForm.ShowModal()
+        ' Mono's combo also loses its selection, with no event, when the settings table accepts
+        ' changes: the setting in use is selected again.
+        If Me.tscbConnectSet.SelectedIndex = -1 Then
+            Me.tscbConnectSet.ComboBox.SelectedValue = SettingConnectForm.SetConnect(DbTools.DataAccess.ConnectionString)
+        End If
     End Sub
 
     Private Sub tsmiFontChange_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiFontChange.Click

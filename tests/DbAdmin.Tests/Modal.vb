@@ -32,6 +32,11 @@ Friend Class Modal
         End Get
     End Property
 
+    ''' <summary>Drops the actions not yet run, kept for modal windows that did not come.</summary>
+    Public Sub [Stop]()
+        _actions.Clear()
+    End Sub
+
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
         _handled.RemoveAll(Function(f) Not f.Visible)
         If _actions.Count = 0 Then
