@@ -315,9 +315,13 @@ Public Class MainForm
         Dim combo As ComboBox = cb.ComboBox
         ' Mono raises this again, with the same setting still selected, each time the settings
         ' table accepts changes (保存, 名称変更 and 削除 in SettingConnectForm): only another
-        ' setting counts.
+        ' setting reconnects; the same one, perhaps saved with other values, takes them for the
+        ' next connection.
         Static shown As DataRowView = Nothing
-        If combo.SelectedItem Is shown Then Exit Sub
+        If combo.SelectedItem Is shown Then
+            If shown IsNot Nothing Then DbTools.DataAccess.ConnectionString = SettingConnectForm.GetConnect(CType(combo.SelectedValue, String))
+            Exit Sub
+        End If
         shown = CType(combo.SelectedItem, DataRowView)
         If combo.SelectedIndex <> -1 Then
             Try

@@ -146,6 +146,32 @@ Public Class DatabaseTests
         Assert.Equal({"items", "more", "tags"}, Texts(roots(0).Nodes))
         Assert.Equal({"add_item", "item_count", "items_touch", "items_trg"}, Texts(roots(2).Nodes))
 
+        ' The setting in use saved with another DB名 while connected leaves the connection and the
+        ' tree alone; 接続 off and on then connects to that database.
+        Using c As New SqlClient.SqlConnection(ConnectString.Replace("=dbadmin_test", "=dbadmin"))
+            c.Open()
+            Call New SqlClient.SqlCommand("drop table if exists only_dbadmin; create table only_dbadmin (id int)", c).ExecuteNonQuery()
+        End Using
+        Dim resaving As Modal = Modal.Answer(
+            Sub(dlg)
+                Dim d As SettingConnectForm = DirectCast(dlg, SettingConnectForm)
+                d.txtCatalog.Text = "dbadmin"
+                Leave(d.txtCatalog)
+                d.btnSave.PerformClick()
+                d.btnClose.PerformClick()
+            End Sub, Modal.Press(DialogResult.OK), Modal.Press(DialogResult.OK))
+        f.tsmiSettingConnect.PerformClick()
+        Pump(Function() Not f.silObjects.bwSetTreeView.IsBusy)
+        Assert.Equal({"items", "more", "tags"}, Texts(roots(0).Nodes))
+        f.tsbConnect.PerformClick()
+        f.tsbConnect.PerformClick()
+        Pump(Function() Not f.silObjects.bwSetTreeView.IsBusy)
+        resaving.Stop()
+        Assert.Empty(resaving.Messages)
+        Assert.Equal("other", f.tscbConnectSet.Text)
+        Assert.Contains("only_dbadmin", Texts(roots(0).Nodes))
+        DbTools.DataAccess.ExecuteSql("drop table only_dbadmin")
+
         ' A tree load that the server fails part way says why.
         DbTools.DataAccess.ExecuteSql("alter view sys.columns rename to columns_away")
         Try
